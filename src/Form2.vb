@@ -22,8 +22,8 @@ Public Class Form2
     Private oDocument As Object
 
     ''' <summary>
-    ''' Word copies and their rich-text output go here. File.Copy throws if this folder is missing,
-    ''' and nothing here creates it.
+    ''' Word copies and their rich-text output go here. File.Copy throws if this folder is missing;
+    ''' Form5's Load creates it.
     ''' </summary>
     Dim MyPersonalFolder = Environment.GetFolderPath( _
         Environment.SpecialFolder.ApplicationData) & "\Dalvalia\TempFile"

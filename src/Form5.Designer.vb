@@ -22,7 +22,9 @@ Partial Class Form5
     'コード エディターを使って変更しないでください。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.Button1 = New System.Windows.Forms.Button
         Me.TextBox1 = New System.Windows.Forms.TextBox
+        Me.Button2 = New System.Windows.Forms.Button
         Me.Label8 = New System.Windows.Forms.Label
         Me.Label17 = New System.Windows.Forms.Label
         Me.ListView1 = New System.Windows.Forms.ListView
@@ -40,8 +42,18 @@ Partial Class Form5
         Me.StatusStrip1 = New System.Windows.Forms.StatusStrip
         Me.ToolStripStatusLabel1 = New System.Windows.Forms.ToolStripStatusLabel
         Me.ToolStripStatusLabel2 = New System.Windows.Forms.ToolStripStatusLabel
+        Me.FolderBrowserDialog1 = New System.Windows.Forms.FolderBrowserDialog
         Me.StatusStrip1.SuspendLayout()
         Me.SuspendLayout()
+        '
+        'Button1
+        '
+        Me.Button1.Location = New System.Drawing.Point(12, 12)
+        Me.Button1.Name = "Button1"
+        Me.Button1.Size = New System.Drawing.Size(110, 23)
+        Me.Button1.TabIndex = 0
+        Me.Button1.Text = "フォルダを開く"
+        Me.Button1.UseVisualStyleBackColor = True
         '
         'TextBox1
         '
@@ -49,6 +61,15 @@ Partial Class Form5
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.Size = New System.Drawing.Size(200, 19)
         Me.TextBox1.TabIndex = 1
+        '
+        'Button2
+        '
+        Me.Button2.Location = New System.Drawing.Point(336, 12)
+        Me.Button2.Name = "Button2"
+        Me.Button2.Size = New System.Drawing.Size(70, 23)
+        Me.Button2.TabIndex = 2
+        Me.Button2.Text = "検索"
+        Me.Button2.UseVisualStyleBackColor = True
         '
         'Label8
         '
@@ -211,7 +232,9 @@ Partial Class Form5
         Me.Controls.Add(Me.ListView1)
         Me.Controls.Add(Me.Label17)
         Me.Controls.Add(Me.Label8)
+        Me.Controls.Add(Me.Button2)
         Me.Controls.Add(Me.TextBox1)
+        Me.Controls.Add(Me.Button1)
         Me.Name = "Form5"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "AreDore 1.2"
@@ -221,7 +244,9 @@ Partial Class Form5
         Me.PerformLayout()
 
     End Sub
+    Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents Button2 As System.Windows.Forms.Button
     Friend WithEvents Label8 As System.Windows.Forms.Label
     Friend WithEvents Label17 As System.Windows.Forms.Label
     Friend WithEvents ListView1 As System.Windows.Forms.ListView
@@ -239,4 +264,5 @@ Partial Class Form5
     Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
     Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
 End Class

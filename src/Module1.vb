@@ -370,7 +370,7 @@ Module Module1
                         Form5.RichTextBox3.Rtf = Form5.RichTextBox2.Rtf
                         Form5.RichTextBox4.Rtf = Form5.RichTextBox2.Rtf
                         Form5.RichTextBoxG.Rtf = Form5.RichTextBox2.Rtf
-                        Form5.Text = file1 & " - AreDore 1.0"
+                        Form5.Text = file1 & " - AreDore 1.2"
                     Catch ex As Exception
                         MessageBox.Show(ex.Message, "読み込み失敗", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Form5.Text = "AreDore 1.2"

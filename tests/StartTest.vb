@@ -10,12 +10,13 @@ Public Class StartTest
     <Fact>
     Public Sub StartOpensForm5AsTheMainWindow()
         Dim main As Form = Nothing
+        Dim others = Application.OpenForms.OfType(Of AreDore.Form5)().ToList()
         Dim program As New Thread(Sub() GetType(AreDore.Form5).Assembly.EntryPoint.Invoke(Nothing, {New String() {}}))
         program.Start()
         Dim until As Date = Now.AddSeconds(30)
         Do While main Is Nothing AndAlso Now < until AndAlso program.IsAlive
             Thread.Sleep(100)
-            main = Application.OpenForms.OfType(Of AreDore.Form5)().FirstOrDefault()
+            main = Application.OpenForms.OfType(Of AreDore.Form5)().Except(others).FirstOrDefault()
         Loop
         Assert.NotNull(main)
         Assert.Equal("AreDore 1.2", main.Text)
