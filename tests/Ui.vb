@@ -35,7 +35,14 @@ Friend Module Ui
     ''' </summary>
     Sub ClickRow(ByVal main As AreDore.Form5, ByVal name As String)
         Row(main, name).Selected = True
-        GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main.ListView1, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+        Mouse(main.ListView1, "OnMouseClick")
+    End Sub
+
+    ''' <summary>
+    ''' Raises a mouse event of the left button on the control, through its On method.
+    ''' </summary>
+    Sub Mouse(ByVal target As Control, ByVal handler As String)
+        GetType(Control).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
     End Sub
 
     ''' <summary>
