@@ -25,6 +25,7 @@ Partial Class Form5
         Me.Button1 = New System.Windows.Forms.Button
         Me.TextBox1 = New System.Windows.Forms.TextBox
         Me.Button2 = New System.Windows.Forms.Button
+        Me.Button3 = New System.Windows.Forms.Button
         Me.Label8 = New System.Windows.Forms.Label
         Me.Label17 = New System.Windows.Forms.Label
         Me.ListView1 = New System.Windows.Forms.ListView
@@ -70,6 +71,15 @@ Partial Class Form5
         Me.Button2.TabIndex = 2
         Me.Button2.Text = "検索"
         Me.Button2.UseVisualStyleBackColor = True
+        '
+        'Button3
+        '
+        Me.Button3.Location = New System.Drawing.Point(412, 12)
+        Me.Button3.Name = "Button3"
+        Me.Button3.Size = New System.Drawing.Size(80, 23)
+        Me.Button3.TabIndex = 3
+        Me.Button3.Text = "ごみ箱へ"
+        Me.Button3.UseVisualStyleBackColor = True
         '
         'Label8
         '
@@ -232,6 +242,7 @@ Partial Class Form5
         Me.Controls.Add(Me.ListView1)
         Me.Controls.Add(Me.Label17)
         Me.Controls.Add(Me.Label8)
+        Me.Controls.Add(Me.Button3)
         Me.Controls.Add(Me.Button2)
         Me.Controls.Add(Me.TextBox1)
         Me.Controls.Add(Me.Button1)
@@ -247,6 +258,7 @@ Partial Class Form5
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
     Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Button3 As System.Windows.Forms.Button
     Friend WithEvents Label8 As System.Windows.Forms.Label
     Friend WithEvents Label17 As System.Windows.Forms.Label
     Friend WithEvents ListView1 As System.Windows.Forms.ListView

@@ -48,4 +48,20 @@ Public Class Form5
         Form2.Show()
     End Sub
 
+    ''' <summary>
+    ''' ごみ箱へ: sends the selected row's file to the Recycle Bin; the row leaves the list once the
+    ''' file has gone.
+    ''' </summary>
+    Private Sub Button3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button3.Click
+        If ListView1.SelectedItems.Count = 0 Then Exit Sub
+        Dim item As ListViewItem = ListView1.SelectedItems(0)
+        Dim operation As New GoToTrash.NativeMethods.SHFILEOPSTRUCT
+        operation.wFunc = GoToTrash.NativeMethods.FO_DELETE
+        operation.fFlags = GoToTrash.NativeMethods.FOF_ALLOWUNDO
+        operation.pFrom = ToolStripStatusLabel1.Text & "\" & item.Text & vbNullChar
+        If GoToTrash.NativeMethods.SHFileOperation(operation) = 0 Then
+            ListView1.Items.Remove(item)
+        End If
+    End Sub
+
 End Class
