@@ -70,7 +70,9 @@ Public Class Form2
             Do Until i = list_count
 
                 ' The window title doubles as the cancel flag set by Button1_MouseDown. The text
-                ' must match exactly, and it is checked only before each item starts.
+                ' must match exactly, and it is checked only before each item starts, once a press
+                ' of キャンセル has been let in.
+                Application.DoEvents()
                 If Me.Text = "中断しています…" Then Exit Do
                 ' Value stays within Maximum = list_count. With 10 items the third pass shows 3
                 ' and "3/10".
@@ -169,7 +171,7 @@ Public Class Form2
                                 Try
                                     System.IO.File.Delete(out_file)
                                     System.IO.File.Delete(in_temp_file)
-                                    word_server.Quit()
+                                    If word_server IsNot Nothing Then word_server.Quit()
                                     word_server = Nothing
                                     Label4.Text = ""
                                     GC.Collect()
@@ -191,13 +193,17 @@ Public Class Form2
 
                                 End Try
                             Catch ex As Exception
-                                ' Any failure in opening, converting or loading removes the temp
-                                ' files and marks the row as unreadable.
+                                ' Any failure in opening, converting or loading quits Word, which may
+                                ' still hold the copy, removes the temp files and marks the row as
+                                ' unreadable.
+                                Try
+                                    word_server.Quit()
+                                    word_server = Nothing
+                                Catch ex_e As Exception
+                                End Try
                                 Try
                                     System.IO.File.Delete(out_file)
                                     System.IO.File.Delete(in_temp_file)
-                                    word_server.Quit()
-                                    word_server = Nothing
                                     Label4.Text = ""
                                     GC.Collect()
 
@@ -272,10 +278,13 @@ Public Class Form2
 
                             Catch ex As Exception
                                 Try
-                                    System.IO.File.Delete(out_file)
-                                    System.IO.File.Delete(in_temp_file)
                                     word_server.Quit()
                                     word_server = Nothing
+                                Catch ex_e As Exception
+                                End Try
+                                Try
+                                    System.IO.File.Delete(out_file)
+                                    System.IO.File.Delete(in_temp_file)
                                     Label4.Text = ""
                                     GC.Collect()
 

@@ -1,7 +1,7 @@
 Imports System.Runtime.InteropServices
 Public Class GoToTrash
     Friend Class NativeMethods
-        <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Unicode, Pack:=1)> _
+        <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Unicode)> _
         Public Structure SHFILEOPSTRUCT
             Friend hwnd As IntPtr
             Friend wFunc As Integer

@@ -108,7 +108,7 @@ Module Module1
                     Dim fi As New System.IO.FileInfo(flnm)
                     Dim lng As Long = fi.Length
                     ' "#,##0" groups thousands: 1234567 shows as "1,234,567 バイト".
-                    .Label7.Text = "サイズ　　：" & Format(CInt(lng), "#,##0") & " バイト"
+                    .Label7.Text = "サイズ　　：" & Format(lng, "#,##0") & " バイト"
                 Next
             End With
         Catch ex As Exception
@@ -244,13 +244,16 @@ Module Module1
                         Catch ex As Exception
                         End Try
                     Catch ex As Exception
+                        ' Word is quit first, in case it was started and still holds the copy;
+                        ' the temp files go after it.
                         Try
-                            ' Failure cleanup uses the same order: the temp files go first, then
-                            ' Word is quit in case it was started.
-                            File.Delete(out_file)
-                            File.Delete(infile)
                             word_server.Quit()
                             word_server = Nothing
+                        Catch
+                        End Try
+                        Try
+                            File.Delete(out_file)
+                            File.Delete(infile)
                         Catch
                         End Try
                         MessageBox.Show(ex.Message, "docx")
@@ -337,10 +340,13 @@ Module Module1
                         End Try
                     Catch ex As Exception
                         Try
-                            File.Delete(out_file)
-                            File.Delete(infile)
                             word_server.Quit()
                             word_server = Nothing
+                        Catch
+                        End Try
+                        Try
+                            File.Delete(out_file)
+                            File.Delete(infile)
                             GC.Collect()
                         Catch
                         End Try

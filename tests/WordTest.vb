@@ -47,18 +47,27 @@ Public Class WordTest
     End Sub
 
     ''' <summary>
-    ''' The search looks at キャンセル between files: Form2 lets events in before each conversion.
+    ''' Searches for "apple" and presses キャンセル once the first file is under way. Form2 lets events
+    ''' in before each file and each conversion.
     ''' </summary>
-    <Fact>
-    Public Sub CancelStopsTheSearch()
-        Dim main = Opened("a.txt", "apple", "b.txt", "apple", "c.txt", "apple")
-        Convert(main, "docx", "a.txt", "b.txt", "c.txt")
+    Private Shared Function SearchCancelled(ByVal main As AreDore.Form5) As String
         main.TextBox1.Text = "apple"
         Using press As New Timer With {.Interval = 10}
-            AddHandler press.Tick, Sub() Application.OpenForms.OfType(Of AreDore.Form2)().ToList().ForEach(Sub(search) Mouse(search.Button1, "OnMouseDown"))
+            AddHandler press.Tick, Sub() Application.OpenForms.OfType(Of AreDore.Form2)().Where(Function(search) search.ProgressBar1.Value > 0).ToList().ForEach(Sub(search) Mouse(search.Button1, "OnMouseDown"))
             press.Start()
-            Assert.Matches("^'apple' を込むテキストが [12]件 見つかりました。$", Messages(AddressOf main.Button2.PerformClick).Single())
+            Return Messages(AddressOf main.Button2.PerformClick).Single()
         End Using
+    End Function
+
+    <Fact>
+    Public Sub CancelStopsTheSearch()
+        Dim main = Opened(Enumerable.Range(10, 40).SelectMany(Function(n) {n & ".txt", "apple"}).ToArray())
+        Assert.Matches("^'apple' を込むテキストが [1-3]?[0-9]件 見つかりました。$", SearchCancelled(main))
+        Assert.False(main.ListView1.Items(39).Font.Bold)
+
+        main = Opened("a.txt", "apple", "b.txt", "apple", "c.txt", "apple")
+        Convert(main, "docx", "a.txt", "b.txt", "c.txt")
+        Assert.Matches("^'apple' を込むテキストが [12]件 見つかりました。$", SearchCancelled(main))
         Assert.True(Row(main, "a.docx").Font.Bold)
         Assert.False(Row(main, "c.docx").Font.Bold)
     End Sub

@@ -19,7 +19,6 @@
 #define FO_DELETE 0x3
 #define FOF_ALLOWUNDO 0x40
 
-#pragma pack(push, 1)
 typedef struct {
     void *hwnd;
     int32_t wFunc;
@@ -30,7 +29,6 @@ typedef struct {
     void *hNameMappings;
     const uint16_t *lpszProgressTitle;
 } SHFILEOPSTRUCTW;
-#pragma pack(pop)
 
 /* One UTF-16 path of src into out as UTF-8, "\" as "/"; returns its terminating null, or NULL
  * when it does not fit. */
