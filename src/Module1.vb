@@ -194,7 +194,7 @@ Module Module1
                         out_path = System.IO.Path.GetDirectoryName(in_file)
                         'Wordドキュメントを開く
 
-                        file_format = 6
+                        file_format = FORMAT_RTF
 
                         '取得フォルダの変更
                         word_server.ChangeFileOpenDirectory(in_path)
@@ -302,7 +302,7 @@ Module Module1
                         out_path = System.IO.Path.GetDirectoryName(in_file)
                         'Wordドキュメントを開く
 
-                        file_format = 6
+                        file_format = FORMAT_RTF
 
                         '取得フォルダの変更
                         word_server.ChangeFileOpenDirectory(in_path)
