@@ -43,9 +43,6 @@ Module Module1
     ''' </summary>
     Public Sub TEraseTempFiles()
         On Error Resume Next
-        ' These locals shadow the module fields of the same name and hold the same paths.
-        Dim MyPersonalFolder = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Dalvalia\TempFile"
-        Dim MyRecentFolder = Environment.GetFolderPath(Environment.SpecialFolder.Recent)
 
         File.Delete(MyPersonalFolder & "\TempFile.docx")
         File.Delete(MyPersonalFolder & "\TempFile.doc")
