@@ -85,7 +85,7 @@ Module Module1
                     .Label3.Text = "作成日　　：" & File.GetCreationTime(flnm)
                     .Label4.Text = "更新日　　：" & File.GetLastWriteTime(flnm)
                     .Label5.Text = "アクセス日 ：" & File.GetLastAccessTime(flnm)
-                    Dim flag As String = File.GetAttributes(flnm)
+                    Dim flag As FileAttributes = File.GetAttributes(flnm)
                     ' Later checks overwrite earlier ones, so only one attribute is shown, with
                     ' priority System, Compressed, Hidden, ReadOnly. A hidden system file shows
                     ' システムファイル.
@@ -103,9 +103,8 @@ Module Module1
                         .Label6.Text = "属性　　　 ：システムファイル"
                     End If
                     Dim fi As New System.IO.FileInfo(flnm)
-                    Dim lng As Long = fi.Length
                     ' "#,##0" groups thousands: 1234567 shows as "1,234,567 バイト".
-                    .Label7.Text = "サイズ　　：" & Format(lng, "#,##0") & " バイト"
+                    .Label7.Text = "サイズ　　：" & Format(fi.Length, "#,##0") & " バイト"
                 Next
             End With
         Catch ex As Exception
