@@ -165,15 +165,14 @@ Module Module1
                     Form5.Refresh()
                     Form5.Cursor = Cursors.WaitCursor
 
-                    Dim f1 As String = file1
                     Try
                         ' Word works on a copy in MyPersonalFolder, overwriting any earlier copy
                         ' of the same name, so Word never opens the source. A failed copy is
                         ' swallowed here, and the Open below then fails into the Catch.
-                        System.IO.File.Copy(flnm, MyPersonalFolder & "\" & f1, True)
+                        System.IO.File.Copy(flnm, MyPersonalFolder & "\" & file1, True)
                     Catch ex As Exception
                     End Try
-                    Dim infile As String = MyPersonalFolder & "\" & f1
+                    Dim infile As String = MyPersonalFolder & "\" & file1
                     Try
                         'ここから変換処理のコード
                         'Wordの起動
@@ -216,9 +215,9 @@ Module Module1
                         Form5.RichTextBoxG.Rtf = Form5.RichTextBox2.Rtf
                         Try
                             Dim xlink As String
-                            xlink = MyRecentFolder & "\" & f1 & ".lnk"
+                            xlink = MyRecentFolder & "\" & file1 & ".lnk"
                             File.Delete(xlink)
-                            xlink = System.IO.Path.ChangeExtension(MyRecentFolder & "\" & f1, "rtf")
+                            xlink = System.IO.Path.ChangeExtension(MyRecentFolder & "\" & file1, "rtf")
                             xlink = xlink & ".lnk"
                             File.Delete(xlink)
                         Catch ex As Exception
@@ -263,9 +262,9 @@ Module Module1
                     ' copy and its RTF: "a.docx" gives "a.docx.lnk" and "a.rtf.lnk".
                     Try
                         Dim xlink As String
-                        xlink = MyRecentFolder & "\" & f1 & ".lnk"
+                        xlink = MyRecentFolder & "\" & file1 & ".lnk"
                         File.Delete(xlink)
-                        xlink = System.IO.Path.ChangeExtension(MyRecentFolder & "\" & f1, "rtf")
+                        xlink = System.IO.Path.ChangeExtension(MyRecentFolder & "\" & file1, "rtf")
                         xlink = xlink & ".lnk"
                         File.Delete(xlink)
                     Catch ex As Exception
@@ -278,12 +277,11 @@ Module Module1
                     Form5.Refresh()
                     Form5.Cursor = Cursors.WaitCursor
 
-                    Dim f1 As String = file1
                     Try
-                        System.IO.File.Copy(flnm, MyPersonalFolder & "\" & f1, True)
+                        System.IO.File.Copy(flnm, MyPersonalFolder & "\" & file1, True)
                     Catch ex As Exception
                     End Try
-                    Dim infile As String = MyPersonalFolder & "\" & f1
+                    Dim infile As String = MyPersonalFolder & "\" & file1
                     Try
                         'ここから変換処理のコード
                         'Wordの起動
@@ -355,9 +353,9 @@ Module Module1
                     End Try
                     Try
                         Dim xlink As String
-                        xlink = MyRecentFolder & "\" & f1 & ".lnk"
+                        xlink = MyRecentFolder & "\" & file1 & ".lnk"
                         File.Delete(xlink)
-                        xlink = System.IO.Path.ChangeExtension(MyRecentFolder & "\" & f1, "rtf")
+                        xlink = System.IO.Path.ChangeExtension(MyRecentFolder & "\" & file1, "rtf")
                         xlink = xlink & ".lnk"
                         File.Delete(xlink)
                     Catch ex As Exception
