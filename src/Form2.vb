@@ -53,7 +53,7 @@ Public Class Form2
             Dim listview_item As ListViewItem
             Dim i As Integer
             Dim file As String
-            Dim temp_file As String
+            Dim file_name As String
             Dim extension As String
             Dim target_text As String
             Dim list_count As Integer
@@ -85,13 +85,13 @@ Public Class Form2
 
                 For Each listview_item In Form5.ListView1.SelectedItems
 
-                    temp_file = listview_item.SubItems(0).Text
+                    file_name = listview_item.SubItems(0).Text
                     ' The status label holds the folder of the listed files; the row text is only
                     ' the file name.
-                    file = Form5.ToolStripStatusLabel1.Text & "\" & temp_file
+                    file = Form5.ToolStripStatusLabel1.Text & "\" & file_name
                     extension = Path.GetExtension(file)
                     Label1.Text = .ToolStripStatusLabel1.Text
-                    Label2.Text = temp_file
+                    Label2.Text = file_name
 
                     ' Lowercased so ".TXT" or ".Docx" take the same branch.
                     Select Case extension.ToLower()
@@ -122,15 +122,14 @@ Public Class Form2
                         Case ".doc"
                             Label4.Text = "テキスト変換中…"
                             Me.Refresh()
-                            Dim title As String = temp_file
                             Try
                                 ' Word works on an overwritten copy in the temp folder, never on
                                 ' the listed file itself.
-                                System.IO.File.Copy(file, MyPersonalFolder & "\" & title, True)
+                                System.IO.File.Copy(file, MyPersonalFolder & "\" & file_name, True)
                             Catch ex As Exception
                                 TErrorFile()
                             End Try
-                            Dim in_temp_file As String = MyPersonalFolder & "\" & title
+                            Dim in_temp_file As String = MyPersonalFolder & "\" & file_name
                             Try
                                 Application.DoEvents()
 
@@ -183,9 +182,9 @@ Public Class Form2
                                 ' File.Delete does not throw for a missing file. For "a.doc" it
                                 ' removes "a.doc.lnk" and "a.rtf.lnk".
                                 Try
-                                    Dim open_file As String = MyRecentFolder & "\" & title & ".lnk"
+                                    Dim open_file As String = MyRecentFolder & "\" & file_name & ".lnk"
                                     System.IO.File.Delete(open_file)
-                                    open_file = Path.ChangeExtension(MyRecentFolder & "\" & title, "rtf")
+                                    open_file = Path.ChangeExtension(MyRecentFolder & "\" & file_name, "rtf")
                                     open_file = open_file & ".lnk"
                                     System.IO.File.Delete(open_file)
 
@@ -216,9 +215,9 @@ Public Class Form2
 
                             End Try
                             Try
-                                Dim open_file As String = MyRecentFolder & "\" & title & ".lnk"
+                                Dim open_file As String = MyRecentFolder & "\" & file_name & ".lnk"
                                 System.IO.File.Delete(open_file)
-                                open_file = Path.ChangeExtension(MyRecentFolder & "\" & title, "rtf")
+                                open_file = Path.ChangeExtension(MyRecentFolder & "\" & file_name, "rtf")
                                 open_file = open_file & ".lnk"
                                 System.IO.File.Delete(open_file)
 
@@ -229,13 +228,12 @@ Public Class Form2
                         Case ".docx"
                             Label4.Text = "テキスト変換中…"
                             Me.Refresh()
-                            Dim title As String = temp_file
                             Try
-                                System.IO.File.Copy(file, MyPersonalFolder & "\" & title, True)
+                                System.IO.File.Copy(file, MyPersonalFolder & "\" & file_name, True)
                             Catch ex As Exception
                                 TErrorFile()
                             End Try
-                            Dim in_temp_file As String = MyPersonalFolder & "\" & title
+                            Dim in_temp_file As String = MyPersonalFolder & "\" & file_name
                             Try
                                 Application.DoEvents()
 
@@ -297,9 +295,9 @@ Public Class Form2
                             End Try
 
                             Try
-                                Dim open_file As String = MyRecentFolder & "\" & title & ".lnk"
+                                Dim open_file As String = MyRecentFolder & "\" & file_name & ".lnk"
                                 System.IO.File.Delete(open_file)
-                                open_file = Path.ChangeExtension(MyRecentFolder & "\" & title, "rtf")
+                                open_file = Path.ChangeExtension(MyRecentFolder & "\" & file_name, "rtf")
                                 open_file = open_file & ".lnk"
                                 System.IO.File.Delete(open_file)
 
